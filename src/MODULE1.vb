@@ -39,6 +39,7 @@ Module Module1
     Public oldpos As Boolean 'состояние позиционности ручного генератора на момент выполнения команды генерации
     Public verL, verR, verRL, vermax, equ, ver, dx, dy, kg, kv, jsingl As Single
     Public isingl, indn, indk As Single
+    Public x5, x6 As Single 'рекомендуемая толщина штриха (от и до)
     ''' <summary>
     ''' fnt holds 84*1024 = 86016 bytes, which is exactly 256 glyphs of the largest cell, 48x56 =
     ''' 336 bytes each. The declared bound adds one extra element.

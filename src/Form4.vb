@@ -1,0 +1,33 @@
+Public Class Form4
+
+    ''' <summary>
+    ''' Only the cells at least as wide and as high as the current one are offered, because
+    ''' resizeg and resizev can only repeat columns and rows.
+    ''' </summary>
+    Private Sub Form4_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        ComboBox1.Items.Clear()
+        For Each tex1 In New String() {"6 x 8", "8 x 8", "12 x 16", "16 x 16", "16 x 24", "24 x 32", "32 x 40", "40 x 48", "48 x 56"}
+            ncolout = Val(tex1)
+            nstrout = Val(Mid(tex1, InStr(tex1, "x") + 1))
+            If ncolout >= ncol And nstrout >= nstr And ncolout * nstrout > ncol * nstr Then ComboBox1.Items.Add(tex1)
+        Next
+        If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
+    End Sub
+
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        If ComboBox1.SelectedIndex < 0 Then
+            tip = "end"
+        Else
+            ncolout = Val(ComboBox1.Text)
+            nstrout = Val(Mid(ComboBox1.Text, InStr(ComboBox1.Text, "x") + 1))
+            cbout = ncolout * nstrout / 8
+            tip = "resize"
+        End If
+        Me.Close()
+    End Sub
+
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+        tip = "end"
+        Me.Close()
+    End Sub
+End Class

@@ -1,0 +1,8 @@
+Namespace My
+    Partial Friend Class MyApplication
+        'Главная форма приложения
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.WindowsApplication1.Form1
+        End Sub
+    End Class
+End Namespace
