@@ -5,11 +5,11 @@ Public Class Form4
     ''' resizeg and resizev can only repeat columns and rows.
     ''' </summary>
     Private Sub Form4_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Not Visible Then Exit Sub
         ComboBox1.Items.Clear()
-        For Each tex1 In New String() {"6 x 8", "8 x 8", "12 x 16", "16 x 16", "16 x 24", "24 x 32", "32 x 40", "40 x 48", "48 x 56"}
-            ncolout = Val(tex1)
-            nstrout = Val(Mid(tex1, InStr(tex1, "x") + 1))
-            If ncolout >= ncol And nstrout >= nstr And ncolout * nstrout > ncol * nstr Then ComboBox1.Items.Add(tex1)
+        For Each size As String In New String() {"6 x 8", "8 x 8", "12 x 16", "16 x 16", "16 x 24", "24 x 32", "32 x 40", "40 x 48", "48 x 56"}
+            Dim w As Integer = Val(size), h As Integer = Val(Mid(size, InStr(size, "x") + 1))
+            If w >= ncol And h >= nstr And w * h > ncol * nstr Then ComboBox1.Items.Add(size)
         Next
         If ComboBox1.Items.Count > 0 Then ComboBox1.SelectedIndex = 0
     End Sub
