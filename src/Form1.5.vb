@@ -399,7 +399,7 @@ Partial Public Class Form1
         text1(oldsimb).BackColor = Color.White
         cleargen()
         clearpict(sb, cb, ncol, nstr)
-        simb = 0
+        simb = 0 : sb = 0
         oldsimb = 0
         text1(simb).BackColor = Color.Red
         nosave = 0

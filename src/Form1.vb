@@ -234,7 +234,7 @@ Partial Public Class Form1
         If razv = 2 Then tex = "горизонтальная 1"
         If razv = 3 Then tex = "горизонтальная 2"
         Me.Label3.Text = "Шрифт " & ncol & " x " & nstr & ", " & tex
-        simb = 0 : oldsimb = 0
+        simb = 0 : oldsimb = 0 : sb = 0
         ' Cell 0 starts as the current symbol, marked in red.
         Me.text1(simb).BackColor = Color.Red
         Call newhist(cb, sb, hp)

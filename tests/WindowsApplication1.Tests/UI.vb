@@ -36,6 +36,10 @@ Public Module UI
             t.SetApartmentState(ApartmentState.STA)
             t.Start()
             ready.WaitOne()
+            AddHandler AppDomain.CurrentDomain.ProcessExit, Sub()
+                                                              host.Invoke(New Action(AddressOf Application.ExitThread))
+                                                              t.Join()
+                                                          End Sub
         End If
         Dim err As Exception = Nothing
         host.Invoke(New Action(Sub()
@@ -52,10 +56,17 @@ Public Module UI
     End Sub
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs) Handles ticker.Tick
-        answered.RemoveWhere(Function(f) f.IsDisposed OrElse Not f.Visible)
+        answered.RemoveWhere(Function(f) f.IsDisposed)
         Dim top = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal AndAlso f.Visible AndAlso Not answered.Contains(f))
         If top Is Nothing Then Exit Sub
         answered.Add(top)
+        ' A dialog that is hidden and shown again (Form2) is a new window to answer.
+        Dim gone As EventHandler = Nothing
+        gone = Sub(s, a)
+                   answered.Remove(top)
+                   RemoveHandler top.VisibleChanged, gone
+               End Sub
+        AddHandler top.VisibleChanged, gone
         Dim text = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Messages.Add(If(text Is Nothing, top.Text, CStr(text.GetValue(top))))
         If answers.Count = 0 Then
@@ -120,6 +131,12 @@ Public Module UI
         Raise(cell, "OnMouseEnter")
         Click(cell)
         Raise(cell, "OnMouseLeave")
+    End Sub
+
+    ''' <summary>Presses or releases a key on the display, as xdotool does, e.g. "keydown shift".</summary>
+    Public Sub Key(ByVal action As String)
+        Process.Start("xdotool", action).WaitForExit()
+        Application.DoEvents()
     End Sub
 
     Public Function Glyph(ByVal code As Integer) As Byte()

@@ -1,0 +1,86 @@
+Public Class ToolTests
+    Private Shared Function Bytes(ByVal code As Integer) As Integer()
+        Return Glyph(code).Select(Function(v) CInt(v)).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub LineJoinsTheTwoClickedPointsOfTheShownGlyph()
+        Run(Sub()
+                NewFont("8 x 8", 0)
+                Click(Main.text1(65))
+                NewFont("8 x 8", 0)
+                Click(Main.Button15)
+                Pixel(0, 0)
+                Pixel(4, 4)
+                Assert.Equal({1, 2, 4, 8, 16, 0, 0, 0}, Bytes(0))
+                Assert.Equal(0, CInt(clik))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PolylineGoesOnFromTheLastPoint()
+        Run(Sub()
+                NewFont("8 x 8", 0)
+                Click(Main.Button16)
+                Pixel(0, 6)
+                Pixel(3, 6)
+                Pixel(3, 3)
+                Assert.Equal({64, 64, 64, 120, 0, 0, 0, 0}, Bytes(0))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CircleShowsItsRadiusAndDrawsAroundTheCentre()
+        Run(Sub()
+                NewFont("16 x 16", 0)
+                Click(Main.Button17)
+                Pixel(8, 8)
+                Raise(Main.picture1(12 * 16 + 8), "OnMouseEnter")
+                Assert.Equal("R= 4", Main.Label6.Text)
+                Click(Main.picture1(12 * 16 + 8))
+                Dim lit = Enumerable.Range(0, 256).Where(Function(q) clr(q)).Select(Function(q) (q Mod 16 - 8) ^ 2 + (q \ 16 - 8) ^ 2).ToList()
+                Assert.Equal(24, lit.Count)
+                Assert.All(lit, Sub(d2) Assert.InRange(d2, 13, 18))
+                Assert.Equal(16, fnt(8) And 16)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FillPaintsInsideABorderAndWarnsWithoutOne()
+        Run(Sub()
+                NewFont("8 x 8", 0)
+                For q = 1 To 4
+                    Pixel(q, 1) : Pixel(q, 4)
+                Next
+                Pixel(1, 2) : Pixel(1, 3) : Pixel(4, 2) : Pixel(4, 3)
+                Click(Main.Button18)
+                Pixel(2, 2)
+                Assert.Equal({0, 30, 30, 30, 30, 0, 0, 0}, Bytes(0))
+                Assert.Equal(0, resimb)
+                Click(Main.Button18)
+                Reply(DialogResult.OK)
+                Pixel(0, 5)
+                Assert.Equal("Отсутствует или нарушена граница " & vbCr & "области заливки. Конец операции.", Messages.Last())
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PartialShiftsMoveThePixelsUpToTheClickedColumnOrRow()
+        Run(Sub()
+                NewFont("8 x 8", 0)
+                Pixel(1, 1) : Pixel(5, 1) : Pixel(5, 5)
+                Click(Main.Button11)
+                Pixel(3, 0)
+                Assert.Equal({2, 0, 0, 0, 0, 34, 0, 0}, Bytes(0))
+                Click(Main.Button12)
+                Pixel(3, 0)
+                Assert.Equal({0, 2, 0, 0, 0, 34, 0, 0}, Bytes(0))
+                Click(Main.Button13)
+                Pixel(0, 3)
+                Assert.Equal({0, 1, 0, 0, 0, 33, 0, 0}, Bytes(0))
+                Click(Main.Button14)
+                Pixel(0, 3)
+                Assert.Equal({0, 2, 0, 0, 0, 34, 0, 0}, Bytes(0))
+            End Sub)
+    End Sub
+End Class
