@@ -849,11 +849,11 @@ Module Module6
             i = i - ncol
             If clr(i) = False Then push(i, sp)
             i = i + ncol
-            If i \ ncol = 0 Then GoTo 10
+            If i Mod ncol = 0 Then GoTo 10
             i = i - 1
             If clr(i) = False Then push(i, sp)
             i = i + 1
-            If i > ((nstr - 1) * ncol) Then GoTo 10
+            If i >= ((nstr - 1) * ncol) Then GoTo 10
             i = i + ncol
             If clr(i) = False Then push(i, sp)
             i = i - ncol

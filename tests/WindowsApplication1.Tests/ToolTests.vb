@@ -57,10 +57,21 @@ Public Class ToolTests
                 Pixel(2, 2)
                 Assert.Equal({0, 30, 30, 30, 30, 0, 0, 0}, Bytes(0))
                 Assert.Equal(0, resimb)
+                Dim warning = "Отсутствует или нарушена граница " & vbCr & "области заливки. Конец операции."
                 Click(Main.Button18)
                 Reply(DialogResult.OK)
-                Pixel(0, 5)
-                Assert.Equal("Отсутствует или нарушена граница " & vbCr & "области заливки. Конец операции.", Messages.Last())
+                Pixel(0, 7)
+                Assert.Equal(warning, Messages.Last())
+                NewFont("8 x 8", 0)
+                Pixel(0, 1) : Pixel(0, 6)
+                For q = 2 To 5
+                    Pixel(1, q)
+                Next
+                Click(Main.Button18)
+                Reply(DialogResult.OK)
+                Pixel(0, 3)
+                Assert.Equal(warning, Messages.Last())
+                Assert.Equal(0, Bytes(0)(7))
             End Sub)
     End Sub
 
