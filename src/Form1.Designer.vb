@@ -167,7 +167,6 @@ Partial Class Form1
         'ComboBox1
         '
         Me.ComboBox1.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.ComboBox1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBox1.Items.AddRange(New Object() {"Полный", "Сокращенный", "Кириллица", "Произвольный"})
         Me.ComboBox1.Location = New System.Drawing.Point(74, 48)
         Me.ComboBox1.Name = "ComboBox1"
@@ -233,7 +232,6 @@ Partial Class Form1
         'ComboBox2
         '
         Me.ComboBox2.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.ComboBox2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBox2.Items.AddRange(New Object() {"Data code", ".Db code", "Code", "Intel HEX"})
         Me.ComboBox2.Location = New System.Drawing.Point(468, 48)
         Me.ComboBox2.Name = "ComboBox2"
@@ -272,7 +270,6 @@ Partial Class Form1
         'ComboBox3
         '
         Me.ComboBox3.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
-        Me.ComboBox3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.ComboBox3.Items.AddRange(New Object() {"0xNN", "&hNN", "$NN", "#NN", "NNh"})
         Me.ComboBox3.Location = New System.Drawing.Point(766, 48)
         Me.ComboBox3.Name = "ComboBox3"

@@ -10,6 +10,7 @@ Public Module UI
     Public ReadOnly Messages As New List(Of String)
     Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "fnt-tests")
     Private ReadOnly answers As New Queue(Of Action(Of Form))
+    Private ReadOnly unexpected As New List(Of String)
     Private host As Form
     Private ReadOnly answered As New HashSet(Of Form)
     Private WithEvents ticker As System.Windows.Forms.Timer
@@ -45,12 +46,14 @@ Public Module UI
         host.Invoke(New Action(Sub()
                                    answers.Clear()
                                    Messages.Clear()
+                                   unexpected.Clear()
                                    Try
                                        body()
                                    Catch ex As Exception
                                        err = ex
                                    End Try
                                    If err Is Nothing AndAlso answers.Count > 0 Then err = New Exception(answers.Count & " answers not used")
+                                   If err Is Nothing AndAlso unexpected.Count > 0 Then err = New Exception("Not answered: " & unexpected(0))
                                End Sub))
         If err IsNot Nothing Then Throw New Exception("Windows: " & String.Join(" | ", Messages), err)
     End Sub
@@ -70,8 +73,14 @@ Public Module UI
         Dim text = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Messages.Add(If(text Is Nothing, top.Text, CStr(text.GetValue(top))))
         If answers.Count = 0 Then
-            Messages.Add("no answer for: " & Messages.Last())
-            top.DialogResult = DialogResult.Cancel
+            unexpected.Add(Messages.Last())
+            Dim buttons = TryCast(top.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(top), Button())
+            If buttons Is Nothing Then
+                top.DialogResult = DialogResult.Cancel
+            Else
+                Dim last = buttons.Last(Function(button) button IsNot Nothing)
+                top.BeginInvoke(New Action(AddressOf last.PerformClick))
+            End If
         Else
             ' The answer runs after this tick, so that the windows it opens are answered too.
             Dim how = answers.Dequeue()
@@ -89,11 +98,13 @@ Public Module UI
 
     ''' <summary>Answers a file dialog of the program with a path, as if typed and confirmed.</summary>
     Public Sub UseFile(ByVal dialog As FileDialog, ByVal file As String)
-        Answer(Sub(f)
-                   Dim box = DirectCast(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), ComboBox)
-                   box.Text = file
-                   GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {Nothing, EventArgs.Empty})
-               End Sub)
+        Answer(Sub(f) ChooseFile(dialog, file))
+    End Sub
+
+    Public Sub ChooseFile(ByVal dialog As FileDialog, ByVal file As String)
+        Dim box = DirectCast(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog), ComboBox)
+        box.Text = file
+        GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dialog, {Nothing, EventArgs.Empty})
     End Sub
 
     ''' <summary>Answers Form2 with a cell size such as "8 x 8", a layout 0..3 and the polarity.</summary>
