@@ -79,7 +79,7 @@ Partial Public Class Form1
             Form2.ShowDialog(Me)
             If tip = "end" Then
                 FileClose(f)
-                Exit Sub 'если нажата кнопка Отмена
+                loadtype = 2 : GoTo thenothing 'если нажата кнопка Отмена: прежний формат восстанавливается
             End If
         End If
 thenothing:

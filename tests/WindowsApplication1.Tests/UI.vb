@@ -74,13 +74,7 @@ Public Module UI
         Messages.Add(If(text Is Nothing, top.Text, CStr(text.GetValue(top))))
         If answers.Count = 0 Then
             unexpected.Add(Messages.Last())
-            Dim buttons = TryCast(top.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(top), Button())
-            If buttons Is Nothing Then
-                top.DialogResult = DialogResult.Cancel
-            Else
-                Dim last = buttons.Last(Function(button) button IsNot Nothing)
-                top.BeginInvoke(New Action(AddressOf last.PerformClick))
-            End If
+            Press(top, Nothing)
         Else
             ' The answer runs after this tick, so that the windows it opens are answered too.
             Dim how = answers.Dequeue()
@@ -93,7 +87,23 @@ Public Module UI
     End Sub
 
     Public Sub Reply(ByVal result As DialogResult)
-        Answer(Sub(f) f.DialogResult = result)
+        Answer(Sub(f) Press(f, result.ToString()))
+    End Sub
+
+    ''' <summary>Presses the button of a message box that reads as the answer, or its last button.</summary>
+    Private Sub Press(ByVal box As Form, ByVal answer As String)
+        Dim buttons = TryCast(box.GetType().GetField("buttons", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(box), Button())
+        If buttons Is Nothing Then
+            box.DialogResult = If(answer Is Nothing, DialogResult.Cancel, CType([Enum].Parse(GetType(DialogResult), answer), DialogResult))
+            Exit Sub
+        End If
+        Dim shown = buttons.Where(Function(button) button IsNot Nothing).ToList()
+        Dim chosen = shown.FirstOrDefault(Function(button) button.Text.Replace("&", "") = answer)
+        If chosen Is Nothing Then
+            If answer IsNot Nothing Then unexpected.Add("no " & answer & " for: " & Messages.Last())
+            chosen = shown.Last()
+        End If
+        box.BeginInvoke(New Action(AddressOf chosen.PerformClick))
     End Sub
 
     ''' <summary>Answers a file dialog of the program with a path, as if typed and confirmed.</summary>
