@@ -204,7 +204,7 @@ Partial Public Class Form1
             tex = tex & "продолжение приведет к их безвозвратной потере. Продолжить?"
             If MsgBox(tex, MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo, "Предупреждение") = vbNo Then Exit Sub
         End If
-        filemod = ""
+        filemod = "" : frm = ""
         sintax = 0 'синтаксис (по умолчанию принимаем полный)
         tip = "new"
         Form2.ShowDialog(Me)

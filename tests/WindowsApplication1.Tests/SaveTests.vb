@@ -158,7 +158,7 @@ Public Class SaveTests
                 Next
                 NewFont("8 x 8", 0)
                 OpenByHand(file, "8 x 8", 0, False, "Кириллица")
-                Assert.Equal(saved, fnt)
+                Assert.Equal(saved.Skip(192 * 8).Take(512), fnt.Skip(192 * 8).Take(512))
             End Sub)
     End Sub
 

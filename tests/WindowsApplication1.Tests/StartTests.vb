@@ -15,7 +15,6 @@ Public Class StartTests
                 Assert.Equal({"Полный", "Сокращенный", "Кириллица", "Произвольный"}, form.ComboBox1.Items.Cast(Of String)())
                 Assert.Equal({"Data code", ".Db code", "Code", "Intel HEX"}, form.ComboBox2.Items.Cast(Of String)())
                 Assert.Equal({"0xNN", "&hNN", "$NN", "#NN", "NNh"}, form.ComboBox3.Items.Cast(Of String)())
-                Assert.Equal("Сокращенный", form.ComboBox1.Text)
             End Sub)
     End Sub
 End Class

@@ -1,0 +1,76 @@
+Public Class ModelTests
+    <Fact>
+    Public Sub ModelFileOpensInModelModeAndIsSavedBack()
+        Run(Sub()
+                Dim original = IO.File.ReadAllText(OpenTests.ModelFile)
+                Try
+                    NewFont("8 x 8", 0)
+                    nosave = 0
+                    UseFile(Main.OpenFileDialog1, OpenTests.ModelFile)
+                    Reply(DialogResult.OK)
+                    Click(Main.Button2)
+                    Assert.StartsWith("Распознан файл моделей t1.mod.", Messages.Last())
+                    Assert.Equal("Модель", tipZG)
+                    Assert.False(Main.ComboBox1.Visible)
+                    Assert.Equal(&H46, CInt(fnt(8)))
+                    Pixel(0, 0)
+                    Reply(DialogResult.OK)
+                    Click(Main.Button23)
+                    Assert.Equal("Файл моделей t1.mod сохранен.", Messages.Last())
+                    Assert.StartsWith("&h01,&h00,", IO.File.ReadAllLines(OpenTests.ModelFile)(0))
+                    NewFont("8 x 8", 0)
+                    Main.ComboBox1.Text = "Полный"
+                    Assert.Equal(256, IO.File.ReadAllLines(SaveTests.Save("after-model.fnt")).Length)
+                Finally
+                    IO.File.WriteAllText(OpenTests.ModelFile, original)
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ModelRowIsReplacedFromTheFontWithABackupAndABadRowRefused()
+        Run(Sub()
+                Dim original = IO.File.ReadAllText(OpenTests.ModelFile)
+                Dim backup = Application.StartupPath & "\Model\t1.old"
+                Try
+                    NewFont("8 x 8", 0)
+                    Click(Main.text1(65))
+                    Pixel(2, 3)
+                    cf = False
+                    Reply(DialogResult.Yes)
+                    Answer(Sub(f)
+                               Dim d = DirectCast(f, Form5)
+                               d.TextBox1.Text = "4"
+                               Click(d.Button1)
+                               d.TextBox1.Text = "1"
+                               d.CheckBox1.Checked = True
+                               Click(d.Button1)
+                           End Sub)
+                    Reply(DialogResult.OK)
+                    Reply(DialogResult.OK)
+                    Click(Main.Button3)
+                    Assert.Equal({"Недопустимый номер строки!", "Файл моделей обновлен."}, Messages.Skip(Messages.Count - 2))
+                    Assert.Equal(original, IO.File.ReadAllText(backup))
+                    f = FreeFile()
+                    LoadModel(sintax, OpenTests.ModelFile, f)
+                    Assert.Equal({128, 0, 0, 0, 0, 0, 0, 0}, fntres.Skip((16 + 8) * 8).Take(8).Select(Function(v) CInt(v)))
+                    Assert.Equal(&H46, CInt(fntres(8)))
+                Finally
+                    IO.File.WriteAllText(OpenTests.ModelFile, original)
+                    IO.File.Delete(backup)
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingWithUnsavedChangesAsks()
+        Run(Sub()
+                NewFont("8 x 8", 0)
+                Pixel(0, 0)
+                Reply(DialogResult.No)
+                Main.Close()
+                Assert.Equal("Выход из программы приведет к потере" & Chr(13) & "несохраненных данных. Все равно выйти?", Messages.Last())
+                Assert.True(Main.Visible)
+            End Sub)
+    End Sub
+End Class
