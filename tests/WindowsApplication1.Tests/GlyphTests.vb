@@ -1,8 +1,4 @@
 Public Class GlyphTests
-    Private Shared Function Bytes(ByVal code As Integer) As Integer()
-        Return Glyph(code).Select(Function(v) CInt(v)).ToArray()
-    End Function
-
     <Fact>
     Public Sub MovesShiftTheWholeGlyphAndStopAtTheEdge()
         Run(Sub()

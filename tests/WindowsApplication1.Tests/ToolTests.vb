@@ -1,8 +1,4 @@
 Public Class ToolTests
-    Private Shared Function Bytes(ByVal code As Integer) As Integer()
-        Return Glyph(code).Select(Function(v) CInt(v)).ToArray()
-    End Function
-
     <Fact>
     Public Sub LineJoinsTheTwoClickedPointsOfTheShownGlyph()
         Run(Sub()

@@ -164,6 +164,10 @@ Public Module UI
         Return fnt.Skip(code * cb).Take(cb).ToArray()
     End Function
 
+    Public Function Bytes(ByVal code As Integer) As Integer()
+        Return Glyph(code).Select(Function(v) CInt(v)).ToArray()
+    End Function
+
     Public Function Temp(ByVal name As String) As String
         Dim file = Path.Combine(Folder, name)
         If IO.File.Exists(file) Then IO.File.Delete(file)
