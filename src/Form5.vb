@@ -298,13 +298,13 @@ Public Class Form5
                                 nb = sb + offs
                                 If clr(index) Then fnt(nb) = fnt(nb) + 2 ^ x
                             Case Else
-                                k = index \ (ncol * 8)
-                                l = index - k * ncol * 8
-                                y = l \ ncol
-                                offs = l Mod ncol
-                                nb1 = k * ncol + offs
-                                nb = sb + nb1
-                                If clr(index) Then fnt(nb) = fnt(nb) + 2 ^ y
+                                l = index \ ncol
+                                x = index Mod ncol
+                                k = x \ 8
+                                x = index Mod 8
+                                offs = ncol / 8 * l + k
+                                nb = sb + offs
+                                If clr(index) Then fnt(nb) = fnt(nb) + 2 ^ x
                         End Select
                     Next
                     i = i + ncol

@@ -63,6 +63,36 @@ Public Class ModelTests
     End Sub
 
     <Fact>
+    Public Sub ModelUpdateFromAHorizontalFontGivesTheFontBackInItsLayout()
+        Run(Sub()
+                Dim model = Application.StartupPath & "\Model\t3.mod"
+                Dim original = IO.File.ReadAllText(model)
+                Try
+                    NewFont("16 x 16", 3)
+                    Click(Main.text1(65))
+                    Pixel(10, 3)
+                    Dim before = fnt.ToArray()
+                    cf = True : la = True : ru = True : zn = True
+                    Answer(Sub(f)
+                               Dim d = DirectCast(f, Form5)
+                               d.TextBox1.Text = "2"
+                               d.CheckBox1.Checked = False
+                               Click(d.Button1)
+                           End Sub)
+                    Reply(DialogResult.OK)
+                    Click(Main.Button3)
+                    Assert.Equal(3, razv)
+                    Assert.Equal(before, fnt)
+                    f = FreeFile()
+                    LoadModel(sintax, model, f)
+                    Assert.Equal(128, CInt(fntres((32 + 8) * 32 + 16)))
+                Finally
+                    IO.File.WriteAllText(model, original)
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ClosingWithUnsavedChangesAsks()
         Run(Sub()
                 NewFont("8 x 8", 0)
