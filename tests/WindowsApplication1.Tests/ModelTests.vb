@@ -84,7 +84,7 @@ Public Class ModelTests
                     Assert.Equal(3, razv)
                     Assert.Equal(before, fnt)
                     f = FreeFile()
-                    LoadModel(sintax, model, f)
+                    LoadModel(sintax, (model), f)
                     Assert.Equal(128, CInt(fntres((32 + 8) * 32 + 16)))
                 Finally
                     IO.File.WriteAllText(model, original)
