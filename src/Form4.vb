@@ -1,13 +1,13 @@
 Public Class Form4
 
     ''' <summary>
-    ''' Only the cells at least as wide and as high as the current one are offered, because
-    ''' resizeg and resizev can only repeat columns and rows.
+    ''' Of the cell formats that Form2 lists, only those at least as wide and as high as the current
+    ''' one are offered, because resizeg and resizev can only repeat columns and rows.
     ''' </summary>
     Private Sub Form4_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
         If Not Visible Then Exit Sub
         ComboBox1.Items.Clear()
-        For Each size As String In New String() {"6 x 8", "8 x 8", "12 x 16", "16 x 16", "16 x 24", "24 x 32", "32 x 40", "40 x 48", "48 x 56"}
+        For Each size As String In Form2.ComboBox1.Items
             Dim w As Integer = Val(size), h As Integer = Val(Mid(size, InStr(size, "x") + 1))
             If w >= ncol And h >= nstr And w * h > ncol * nstr Then ComboBox1.Items.Add(size)
         Next

@@ -70,8 +70,6 @@ Public Class SaveTests
     <Fact>
     Public Sub EachCharacterSetWritesItsRangeAndLoadsBackInPlace()
         Run(Sub()
-                Main.ComboBox2.Text = "Code"
-                Main.ComboBox3.Text = "$NN"
                 For Each range In {New With {.Name = "Сокращенный", .First = 32, .Last = 255},
                                    New With {.Name = "Кириллица", .First = 192, .Last = 255}}
                     Draw()
@@ -115,8 +113,6 @@ Public Class SaveTests
         Run(Sub()
                 Draw()
                 Main.ComboBox1.Text = "Полный"
-                Main.ComboBox2.Text = "Code"
-                Main.ComboBox3.Text = "$NN"
                 Main.CheckBox1.Checked = True
                 Dim saved = fnt.ToArray()
                 Dim file = Save("negative.fnt")

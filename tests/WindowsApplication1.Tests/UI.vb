@@ -3,8 +3,8 @@ Imports System.Threading
 
 ''' <summary>
 ''' Runs every test on one window thread, as the program runs, and answers the modal windows that
-''' the program opens, in the order the test queued the answers. A window with no answer queued is
-''' cancelled and noted, so that no test waits on a person.
+''' the program opens, in the order the test queued the answers. A window with no answer queued gets
+''' its last button pressed and fails the test, so that no test waits on a person.
 ''' </summary>
 Public Module UI
     Public ReadOnly Messages As New List(Of String)
