@@ -33,10 +33,10 @@ Public Class Form5
     End Sub
 
     ''' <summary>
-    ''' Dispose closes the window without touching the model file.
+    ''' Closes the window without touching the model file.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
 
     ''' <summary>
@@ -323,7 +323,7 @@ Public Class Form5
             showsimb(sb, cb, simb, ncol, nstr, razv)
         End If
         MsgBox("Файл моделей обновлен.")
-        Me.Dispose()
+        Me.Close() : Me.Dispose()
     End Sub
     '---------------------------------------------
 

@@ -55,6 +55,22 @@ Public Class ModelTests
                     LoadModel(sintax, OpenTests.ModelFile, f)
                     Assert.Equal({128, 0, 0, 0, 0, 0, 0, 0}, fntres.Skip((16 + 8) * 8).Take(8).Select(Function(v) CInt(v)))
                     Assert.Equal(&H46, CInt(fntres(8)))
+                    ' After Form5 ends, by either button, the main window takes a real click again.
+                    Dim pick = Sub(code As Integer)
+                                   Dim p = Main.text1(code).PointToScreen(New Point(4, 4))
+                                   Key("mousemove " & p.X & " " & p.Y & " click 1")
+                                   Assert.Equal(code, simb)
+                               End Sub
+                    pick(66)
+                    Dim row As String = Nothing
+                    Reply(DialogResult.Yes)
+                    Answer(Sub(f)
+                               row = DirectCast(f, Form5).TextBox1.Text
+                               Click(DirectCast(f, Form5).Button2)
+                           End Sub)
+                    Click(Main.Button3)
+                    Assert.Equal("", row)
+                    pick(67)
                 Finally
                     IO.File.WriteAllText(OpenTests.ModelFile, original)
                     IO.File.Delete(backup)
