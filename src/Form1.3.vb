@@ -72,8 +72,8 @@ Partial Public Class Form1
 
         text1(simb).ForeColor = Color.Black
         fntsimb(simb) = True
-        ' Slots below 32 and from 95 to 159 show a bullet once they hold pixels.
-        If simb > 94 And simb < 160 Then
+        ' Slots below 32 and from 127 to 191 show a bullet once they hold pixels.
+        If simb > 126 And simb < 192 Then
             text1(simb).Text = Chr(149)
         End If
         If simb < 32 Then
@@ -179,7 +179,7 @@ Partial Public Class Form1
                 If j = 0 Then
                     text1(simb).ForeColor = Color.LightGray
                     fntsimb(simb) = False
-                    If simb > 94 And simb < 160 Then
+                    If simb > 126 And simb < 192 Then
                         text1(simb).Text = ""
                     End If
                     If simb < 32 Then
@@ -188,8 +188,8 @@ Partial Public Class Form1
                 Else
                     text1(simb).Font = New Font("Arial", 12, FontStyle.Bold)
                     text1(simb).ForeColor = Color.Black
-                    fntsimb(simb) = False
-                    If simb > 94 And simb < 160 Then
+                    fntsimb(simb) = True
+                    If simb > 126 And simb < 192 Then
                         text1(simb).Text = Chr(149)
                     End If
                     If simb < 32 Then

@@ -59,15 +59,14 @@ Partial Public Class Form1
                     l = nstr / 8 - 1
                     Do
                         j = i - ncol
-                        k = fnt(j) And 1
                         fnt(i) = fnt(i) \ 2
+                        If l <= 0 Then Exit Do
+                        k = fnt(j) And 1
                         If k = 1 Then fnt(i) = fnt(i) + 128
-                        fnt(j) = fnt(j) \ 2
-                        If l <= 1 Then Exit Do
                         i = j
                         l = l - 1
                     Loop
-                    If i = nb Then Exit Do
+                    If i = nb1 Then Exit Do
                     nb2 = nb2 - 1
                 Loop
             Case Else
@@ -196,16 +195,15 @@ Partial Public Class Form1
                     i = nb1
                     l = ncol / 8 - 1
                     Do
-                        j = i + ncol / 8 - 1
+                        j = i + 1
                         fnt(i) = fnt(i) \ 2
+                        If l <= 0 Then Exit Do
                         k = fnt(j) And 1
                         If k = 1 Then fnt(i) = fnt(i) + 128
-                        fnt(j) = fnt(j) \ 2
-                        If l <= 1 Then Exit Do
                         i = j
                         l = l - 1
                     Loop
-                    If i = nb Then Exit Do
+                    If nb1 = nb Then Exit Do
                     nb1 = nb1 + ncol / 8
                 Loop
         End Select
@@ -292,19 +290,17 @@ Partial Public Class Form1
                     i = nb1
                     l = ncol / 8 - 1
                     Do
-                        j = i - (ncol / 8 - 1)
+                        j = i - 1
                         If fnt(i) > 127 Then fnt(i) = fnt(i) - 128
                         fnt(i) = 2 * fnt(i)
+                        If l <= 0 Then Exit Do
                         If fnt(j) > 127 Then
                             fnt(i) = fnt(i) + 1
-                            fnt(j) = fnt(j) - 128
                         End If
-                        fnt(j) = 2 * fnt(j)
-                        If l <= 1 Then Exit Do
                         i = j
                         l = l - 1
                     Loop
-                    If i = nb Then Exit Do
+                    If nb1 = nb Then Exit Do
                     nb1 = nb1 + ncol / 8
                 Loop
         End Select

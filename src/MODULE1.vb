@@ -107,6 +107,7 @@ Module Module1
         ' области раблочего знакогенератора --- пустое знакоместо со шрифтового поля рабочей строки
         ' и области простого генератора --- пустое знакоместо во всем поле (устанолка защищенной зоны)
         k = nstr * 0.12
+        l = k
         y = (nstr - k) * 0.3
         ' For an 8-row cell the reserved zone is set to exactly one row and one column.
         If nstr = 8 Then
@@ -138,7 +139,7 @@ Module Module1
         Next i
     End Sub
     ''' <summary>
-    ''' Paints the same blank cell as clearzm but leaves fnt unchanged. Here l follows k, so the
+    ''' Paints the same blank cell as clearzm but leaves fnt unchanged. In both l follows k, so the
     ''' reserved bottom rows and right columns have equal width. Example with nstr = 24: k = l =
     ''' 2.88, which rounds to 3, and y = 21 * 0.3 = 6.3, which rounds to 6.
     ''' </summary>
@@ -1159,10 +1160,12 @@ Module Module1
                         x3 = 1
                         Do
                             tex3 = Microsoft.VisualBasic.Mid(tex, x3, 1)
-                            ' The characters ', ; and / end the data part of the line.
+                            ' The characters ', ; and / end the data part of the line; a value before
+                            ' them is still read as the last one.
                             If tex3 = "'" Or tex3 = ";" Or tex3 = "/" Then
                                 'достигнуто окончание обрабатываемой строки
-                                Exit Do
+                                If Microsoft.VisualBasic.Trim(Microsoft.VisualBasic.Mid(tex, x2, x3 - x2)) = "" Then Exit Do
+                                x = x3 - 1
                             End If
                             ' Elements are split at commas. When the scan passes the end of the
                             ' line, the remaining text becomes the last element.

@@ -78,7 +78,7 @@ Module Module6
                     Else
                         perenos = 0
                     End If
-                    If l <> 7 Then
+                    If l <> 1 Then
                         'переводим в двоичный вид
                         tex = ""
                         m = fnt(nb)
@@ -110,8 +110,8 @@ Module Module6
 
                     If nb <> nb1 Then
                         ' Bytes left of nb move one pixel left by dropping bit 7 and doubling.
-                        ' perenos puts the saved pixel into bit 0 of the byte next to nb and is
-                        ' cleared after that single use.
+                        ' perenos puts the saved pixel into bit 0 of the byte on the left, and the
+                        ' dropped bit 7 (k1) goes on into the byte after it.
                         For i = nb - 1 To nb1 Step -1
                             summ = fnt(i)
                             If summ > 127 Then
@@ -123,7 +123,7 @@ Module Module6
                             summ = summ * 2 'следующий пиксел +  хвост предыдущего пиксела
                             summ = summ + perenos
                             'хвост в перенос
-                            If perenos > 0 Then perenos = 0
+                            perenos = k1
                             fnt(i) = summ
                         Next i
                     End If
@@ -156,7 +156,7 @@ Module Module6
                     Else
                         perenos = 0
                     End If
-                    If l <> 7 Then
+                    If l <> 1 Then
                         'переводим в двоичный вид
                         tex = ""
                         ' Characters are prepended, so tex starts with bit 0 and still runs in
@@ -191,7 +191,7 @@ Module Module6
                         For i = nb - 1 To nb1 Step -1
                             summ = fnt(i)
                             If (summ And 1) = 1 Then
-                                summ = summ - 128
+                                summ = summ - 1
                                 k1 = 1
                             Else
                                 k1 = 0
@@ -201,7 +201,7 @@ Module Module6
                             summ = summ \ 2 'следующий пиксел +  хвост предыдущего пиксела
                             summ = summ + perenos
                             'хвост в перенос
-                            If perenos > 0 Then perenos = 0
+                            perenos = k1 * 128
                             fnt(i) = summ
                         Next i
                     End If
@@ -486,7 +486,7 @@ Module Module6
                 l = yn \ ncol
                 nb2 = nb1 + (k - 1)
                 'циклический цетр символ слева не вылезает за 1-й байт каждой строки
-                For i = nb1 To nb2 Step nstr
+                For i = nb1 To nb2 Step 1
                     If fnt(i) > 0 Then Exit Sub
                 Next i
                 'циклический съдвиг символа вверх

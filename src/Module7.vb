@@ -42,7 +42,12 @@ Module Module7
             End If
 
             hp = itemp
-            hist(hp) = hp
+            ' The new state takes the first column that no older slot holds. After a rotation
+            ' that is not always the column numbered hp.
+            hist(hp) = 0
+            Do While Array.IndexOf(hist, hist(hp), hp + 1) >= 0
+                hist(hp) = hist(hp) + 1
+            Loop
 
         Else
             ' With hp at 0 and no free slot below, slots 0..4 rotate. The column of the oldest

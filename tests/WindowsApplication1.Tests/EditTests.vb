@@ -45,6 +45,7 @@ Public Class EditTests
                 Assert.Equal(Glyph(65), Glyph(66))
                 Assert.Equal({1, 2, 0, 0, 0, 0, 0, 0}, Glyph(66).Select(Function(v) CInt(v)))
                 Assert.Equal(Color.Blue.ToArgb(), Main.picture1(9).BackColor.ToArgb())
+                Assert.True(fntsimb(66))
                 Click(Main.text1(65))
                 Assert.Equal(65, simb)
             End Sub)

@@ -15,6 +15,15 @@ Public Class GlyphTests
                 Click(Main.Button9)
                 Click(Main.Button10)
                 Assert.Equal({0, 2, 0, 0, 0, 0, 0, 0}, Bytes(0))
+                ' Layout 1 keeps the top row in bit 7; one band and three bands move one row down.
+                NewFont("8 x 8", 1)
+                Pixel(2, 3)
+                Click(Main.Button10)
+                Assert.Equal({0, 0, 8, 0, 0, 0, 0, 0}, Bytes(0))
+                NewFont("16 x 24", 1)
+                Pixel(0, 9)
+                Click(Main.Button10)
+                Assert.Equal({0, 32, 0}, {Bytes(0)(0), Bytes(0)(16), Bytes(0)(32)})
             End Sub)
     End Sub
 
@@ -33,6 +42,20 @@ Public Class GlyphTests
                 Assert.Equal({0, &H80, 0, 0}, Bytes(0).Take(4))
                 Click(Main.Button10)
                 Assert.Equal({0, 0, 0, &H80}, Bytes(0).Take(4))
+                ' Layout 3 keeps the leftmost pixel in bit 0, with rows of one and of three bytes.
+                NewFont("8 x 8", 3)
+                Pixel(3, 0)
+                Click(Main.Button7)
+                Assert.Equal(4, Bytes(0)(0))
+                Click(Main.Button9)
+                Assert.Equal(8, Bytes(0)(0))
+                NewFont("24 x 32", 3)
+                Pixel(8, 1) : Pixel(17, 1)
+                Click(Main.Button7)
+                Assert.Equal({0, 0, 0, &H80, 0, 1}, Bytes(0).Take(6))
+                Click(Main.Button9)
+                Click(Main.Button9)
+                Assert.Equal({0, 0, 0, 0, 2, 4}, Bytes(0).Take(6))
             End Sub)
     End Sub
 
@@ -68,6 +91,12 @@ Public Class GlyphTests
                 Click(Main.Button6)
                 Assert.Equal(0, Bytes(0)(0))
                 Assert.Equal({"Формат шрифта", "Информация о символе будет удалена. Продолжить?", "Информация о символе будет удалена. Продолжить?", "Данные знакогенератора будут удалены. Продолжить?"}, Messages)
+                ' A cleared 16-row cell keeps two reserved (yellow) rows at the bottom.
+                NewFont("16 x 16", 0)
+                Click(Main.text1(65))
+                Reply(DialogResult.Yes)
+                Click(Main.Button22)
+                Assert.Equal({Color.White.ToArgb(), Color.Yellow.ToArgb()}, {Main.picture1(13 * 16).BackColor.ToArgb(), Main.picture1(14 * 16).BackColor.ToArgb()})
             End Sub)
     End Sub
 
@@ -90,6 +119,18 @@ Public Class GlyphTests
                 Click(Main.Button21)
                 Assert.Equal({3, 3, 3, 0, 0, 0, 0, 0}, Bytes(0))
                 Assert.False(Main.Button21.Visible)
+                ' Past the sixth state the oldest is dropped; an edit after two undos keeps the
+                ' undone-to state as its own undo step.
+                NewFont("8 x 8", 0)
+                Click(Main.Button15)
+                For q = 0 To 5
+                    Pixel(q, 0) : Pixel(q, 1)
+                Next
+                Click(Main.Button20) : Click(Main.Button20)
+                Click(Main.Button15)
+                Pixel(7, 0) : Pixel(7, 1)
+                Click(Main.Button20)
+                Assert.Equal({3, 3, 3, 3, 0, 0, 0, 0}, Bytes(0))
             End Sub)
     End Sub
 End Class

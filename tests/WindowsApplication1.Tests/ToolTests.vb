@@ -88,6 +88,28 @@ Public Class ToolTests
                 Click(Main.Button14)
                 Pixel(0, 3)
                 Assert.Equal({0, 2, 0, 0, 0, 34, 0, 0}, Bytes(0))
+                ' Row layouts carry pixels across byte borders; layout 2 keeps the leftmost pixel in
+                ' bit 7, layout 3 in bit 0.
+                NewFont("24 x 32", 2)
+                Pixel(8, 0) : Pixel(20, 1)
+                Click(Main.Button11)
+                Pixel(17, 0)
+                Assert.Equal({1, 0, 0, 0, 0, 8}, Bytes(0).Take(6))
+                Pixel(22, 0)
+                Assert.Equal({2, 0, 0, 0, 0, 16}, Bytes(0).Take(6))
+                NewFont("24 x 32", 3)
+                Pixel(8, 0) : Pixel(20, 1)
+                Click(Main.Button11)
+                Pixel(17, 0)
+                Assert.Equal({128, 0, 0, 0, 0, 16}, Bytes(0).Take(6))
+                Pixel(22, 0)
+                Assert.Equal({64, 0, 0, 0, 0, 8}, Bytes(0).Take(6))
+                ' A pixel in the top row, in any byte of it, refuses the shift up.
+                NewFont("16 x 16", 2)
+                Pixel(9, 0) : Pixel(3, 2)
+                Click(Main.Button13)
+                Pixel(0, 3)
+                Assert.Equal({0, 64, 0, 0, 16, 0}, Bytes(0).Take(6))
             End Sub)
     End Sub
 End Class
