@@ -61,7 +61,7 @@ Public Class Form5
         tex1 = tex1 + ".mod"
         filemod = tex1
         ' Only rows 0 to 3 fit, because the file holds 4 rows of 16 glyphs.
-        If TextBox1.Text = "" Or Not IsNumeric(TextBox1.Text) Or Val(TextBox1.Text) > 3 Then
+        If TextBox1.Text = "" Or Not IsNumeric(TextBox1.Text) Or Val(TextBox1.Text) < 0 Or Val(TextBox1.Text) > 3 Then
             MsgBox("Недопустимый номер строки!")
             Exit Sub
         End If

@@ -41,10 +41,13 @@ Module Module2
             x3 = 1
 
             ' Scans to the next comma or past the line end; a comment character mid-line drops the
-            ' rest of the line, but tokens already read stay stored.
+            ' rest of the line, and the value before it is read as the line's last one.
             Do
 3:              tex3 = Mid(tex, x3, 1)
-                If tex3 = "'" Or tex3 = ";" Or tex3 = "/" Then GoTo 2
+                If tex3 = "'" Or tex3 = ";" Or tex3 = "/" Then
+                    If Trim(Mid(tex, x2, x3 - x2)) = "" Then GoTo 2
+                    x = x3 - 1
+                End If
                 If tex3 = "," Or x3 > x Then
                     tex2 = Mid(tex, x2, x3 - x2)
                     tex2 = Trim(tex2)
@@ -107,13 +110,11 @@ h_b:
         'Обработка файлов в формате HEX 
 
         kserror = 0
-        Do
+        Do Until EOF(f)
             tex = LineInput(f)
-            ' Only this exact end-of-file record ends the loop.
-            If tex = ":00000001FF" Then
-                filelen = i - 1
-                Exit Do
-            End If
+            ' The end-of-file record, in either case and with any spacing around it, ends the loop,
+            ' as does the file's last line when that record is missing.
+            If UCase(Trim(tex)) = ":00000001FF" Then Exit Do
             ' Only data records (type 00 at characters 8-9) are used; other record types are
             ' skipped.
             If Mid(tex, 8, 2) = "00" Then   ' проверяем на наличие "00"
@@ -168,6 +169,7 @@ h_b:
                 Next j
             End If
         Loop
+        filelen = i - 1
         If kserror = 1 Then
             tex = "В загружаемом HEX-файле" & vbCr
             tex = tex & "ошибка контрольной суммы !"

@@ -101,7 +101,7 @@ Module Module3
         End If
 el:
         If loadtype = 2 Then tip = "end" : GoTo el2
-        If newrazv = 1 Then razvert = "вертикально" Else razvert = "горизонтально"
+        If newrazv < 2 Then razvert = "вертикально" Else razvert = "горизонтально"
         Form1.Panel1.Visible = True : Form1.Panel3.Visible = True : Form1.Panel4.Visible = True
 
         sb = 0 : nb = (sb = 0) : oldsimb = 0 : simb = 0

@@ -112,7 +112,7 @@ Module Module5
                 l = 1
                 n = dj
                 k = di
-                Do While l < ncolout
+                Do While l <= ncolout
                     If n > 0 Then
                         fnt(j) = fntin(i)
                         n = n - 1
@@ -121,7 +121,7 @@ Module Module5
                         l = l + 1
                     End If
                     If l <= ncolout Then
-                        If k > 0 Then
+                        If n = 0 And k > 0 Then
                             fnt(j) = fntin(i - 1)
                             k = k - 1
                             j = j + 1

@@ -61,6 +61,15 @@ Public Class DialogTests
                 Dim lit = Enumerable.Range(0, 256).Where(Function(q) clr(q)).ToArray()
                 Assert.Equal({2 * 16 + 2, 2 * 16 + 3, 3 * 16 + 2, 3 * 16 + 3}, lit)
                 Assert.StartsWith("Шрифт 16 x 16, вертикальная 1", Main.Label3.Text)
+                ' From 24 to 40 columns every three columns become five, the third repeated.
+                NewFont("24 x 32", 0)
+                Pixel(2, 0) : Pixel(23, 0)
+                Answer(Sub(f)
+                           DirectCast(f, Form4).ComboBox1.Text = "40 x 48"
+                           Click(DirectCast(f, Form4).Button1)
+                       End Sub)
+                Click(Main.Button4)
+                Assert.Equal({2, 3, 4, 37, 38, 39}, Enumerable.Range(0, 40 * 48).Where(Function(q) clr(q)).ToArray())
             End Sub)
     End Sub
 End Class

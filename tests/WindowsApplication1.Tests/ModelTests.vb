@@ -40,6 +40,8 @@ Public Class ModelTests
                     Reply(DialogResult.Yes)
                     Answer(Sub(f)
                                Dim d = DirectCast(f, Form5)
+                               d.TextBox1.Text = "-1"
+                               Click(d.Button1)
                                d.TextBox1.Text = "4"
                                Click(d.Button1)
                                d.TextBox1.Text = "1"
@@ -48,8 +50,9 @@ Public Class ModelTests
                            End Sub)
                     Reply(DialogResult.OK)
                     Reply(DialogResult.OK)
+                    Reply(DialogResult.OK)
                     Click(Main.Button3)
-                    Assert.Equal({"Недопустимый номер строки!", "Файл моделей обновлен."}, Messages.Skip(Messages.Count - 2))
+                    Assert.Equal({"Недопустимый номер строки!", "Недопустимый номер строки!", "Файл моделей обновлен."}, Messages.Skip(Messages.Count - 3))
                     Assert.Equal(original, IO.File.ReadAllText(backup))
                     f = FreeFile()
                     LoadModel(sintax, OpenTests.ModelFile, f)

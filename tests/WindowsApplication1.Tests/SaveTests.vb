@@ -155,6 +155,11 @@ Public Class SaveTests
                 NewFont("8 x 8", 0)
                 OpenByHand(file, "8 x 8", 0, False, "Кириллица")
                 Assert.Equal(saved.Skip(192 * 8).Take(512), fnt.Skip(192 * 8).Take(512))
+                ' A file without the end record is read to its last line.
+                IO.File.WriteAllLines(file, lines.Take(32))
+                NewFont("8 x 8", 0)
+                OpenByHand(file, "8 x 8", 0, False, "Кириллица")
+                Assert.Equal(saved.Skip(192 * 8).Take(512), fnt.Skip(192 * 8).Take(512))
             End Sub)
     End Sub
 
