@@ -358,12 +358,12 @@ there_is_exit:
                 fnt(nb) = fnt(nb) + 2 ^ n
             Else : fnt(nb) = fnt(nb) - 2 ^ n : End If 'значение бита,по номеру n в массиве fnt,уменьшается на 2^n 
         End If
-        ' After an edit the glyph is marked non-empty. This marking uses the range 95..159, not
-        ' the 127..191 used after loading.
+        ' After an edit the glyph is marked non-empty, over the same unlabelled range 127..191 as
+        ' after loading.
         If nosavesimb = 1 Then 'если nosavesimb=1, то меняется текущий символ на знакогенераторе картинка если были точки, 
             text1(simb).ForeColor = Color.Black
             text1(simb).Font = New Font("Arial", 12, FontStyle.Bold)
-            If simb > 94 And simb < 160 Then
+            If simb > 126 And simb < 192 Then
                 text1(simb).Text = Chr(149) : End If
             If simb < 32 Then
                 text1(simb).Text = Chr(149)

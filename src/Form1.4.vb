@@ -32,9 +32,9 @@ Partial Public Class Form1
             If Not IsNumeric(TextBox3.Text) Or Not IsNumeric(TextBox4.Text) Then GoTo 400
             xx = Val(TextBox3.Text)
             yy = Val(TextBox4.Text)
-            ' A custom range needs xx < yy <= 255, so a single-character range is rejected.
+            ' A custom range needs 0 <= xx < yy <= 255, so a single-character range is rejected.
             If xx >= yy Then GoTo 400
-            If xx > 255 Or yy > 255 Then GoTo 400
+            If xx < 0 Or xx > 255 Or yy > 255 Then GoTo 400
             ' The range is inclusive, so 32..127 with cb = 8 gives 96 characters, or 768 bytes.
             lfil = yy * cb - xx * cb + cb
         End If
@@ -103,8 +103,8 @@ Partial Public Class Form1
         Else
             tex2 = "Файлы знакогенератора(*.fnt)|*.fnt|Файлы знакогенератора(*.hex)|*.hex|Все файлы(*.*)|*.*"
             SaveFileDialog1.FileName = tex4
-            SaveFileDialog1.Filter = tex2
         End If
+        SaveFileDialog1.Filter = tex2
         SaveFileDialog1.Title = "Сохранить знакогенератор как..."
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             f = FreeFile()

@@ -342,6 +342,7 @@ Partial Public Class Form1
             Exit Sub
         End If
         If resimb = 8 Then
+            clik = 0
             picture1(indn).BackColor = Color.FromArgb(oldcenter)
         End If
         If (resimb = 7 Or resimb = 5) And clik = 1 Then
@@ -370,9 +371,9 @@ Partial Public Class Form1
         If b = 7 Then Exit Sub
         massimb_off(resimb, clik, oldcenter)
         text1(simb).ForeColor = Color.LightGray
-        ' Label text is blanked only for codes below 32 and from 95 to 159. Other glyphs keep
+        ' Label text is blanked only for codes below 32 and from 127 to 191. Other glyphs keep
         ' their text, shown in gray.
-        If (simb > 94 And simb < 160) Then text1(simb).Text = ""
+        If (simb > 126 And simb < 192) Then text1(simb).Text = ""
         If simb < 32 Then text1(simb).Text = ""
         fntsimb(simb) = False
         clearzm(sb, cb, ncol, nstr)

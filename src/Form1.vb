@@ -55,7 +55,7 @@ Partial Public Class Form1
         Me.Panel1.Controls.AddRange(label2)
         'generate TEXT1 (array of textboxes - what is sufficient for production of the font - "ASCII")
         offs = 32 : For i = 0 To 15
-            tex = " ! #$%&'()*+,-_/"
+            tex = " ! #$%&'()*+,-./"
             Me.text1(i + offs).Text = Mid(tex, i + 1, 1)
         Next
         ' The string above has a space at this position because a quote cannot sit inside it, so
@@ -74,7 +74,7 @@ Partial Public Class Form1
             Me.text1(i + offs).Text = Mid(tex, i + 1, 1)
         Next
         offs = 96 : For i = 0 To 15
-            tex = "'abcdefghijklmno"
+            tex = "`abcdefghijklmno"
             Me.text1(i + offs).Text = Mid(tex, i + 1, 1)
         Next
         offs = 112 : For i = 0 To 15
