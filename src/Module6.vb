@@ -998,8 +998,8 @@ Module Module6
                 End If
 20:             'правая верхяя
                 indk = indn - xi + yi * ncol
-                ' Points past indmax = nstr * ncol are skipped.
-                If indk > indmax Then GoTo 35
+                ' Points at or past indmax = nstr * ncol lie below the grid and are skipped.
+                If indk >= indmax Then GoTo 35
                 If xn >= xi Then
                     clr(indk) = True
                     If Form1.picture1(indk).BackColor = Color.FromArgb(Col_yellow) Then Form1.picture1(indk).BackColor = Color.FromArgb(Col_red) : GoTo 35
@@ -1009,7 +1009,7 @@ Module Module6
                 End If
 35:             'правая нижняя
                 indk = indn + xi + yi * ncol
-                If indk > indmax Then GoTo 50
+                If indk >= indmax Then GoTo 50
                 If xn + xi <= ncol - 1 Then
                     clr(indk) = True
                     If Form1.picture1(indk).BackColor = Color.FromArgb(Col_yellow) Then Form1.picture1(indk).BackColor = Color.FromArgb(Col_red) : GoTo 50
@@ -1039,7 +1039,7 @@ Module Module6
                 End If
 80:             'правая верхяя
                 indk = indn - yi + xi * ncol
-                If indk > indmax Then GoTo 95
+                If indk >= indmax Then GoTo 95
                 If xn >= yi Then
                     clr(indk) = True
                     If Form1.picture1(indk).BackColor = Color.FromArgb(Col_yellow) Then Form1.picture1(indk).BackColor = Color.FromArgb(Col_red) : GoTo 95
@@ -1049,7 +1049,7 @@ Module Module6
                 End If
 95:             'правая нижняя
                 indk = indn + yi + xi * ncol
-                If indk > indmax Then GoTo 110
+                If indk >= indmax Then GoTo 110
                 If xn + yi <= ncol - 1 Then
                     clr(indk) = True
                     If Form1.picture1(indk).BackColor = Color.FromArgb(Col_yellow) Then Form1.picture1(indk).BackColor = Color.FromArgb(Col_red) : GoTo 110

@@ -38,6 +38,14 @@ Public Class ToolTests
                 Assert.Equal(24, lit.Count)
                 Assert.All(lit, Sub(d2) Assert.InRange(d2, 13, 18))
                 Assert.Equal(16, fnt(8) And 16)
+                ' A circle reaching just below the grid skips the point there.
+                NewFont("8 x 8", 0)
+                NewFont("16 x 16", 0)
+                Click(Main.Button17)
+                Pixel(0, 12)
+                Pixel(0, 8)
+                Assert.True(clr(8 * 16))
+                Assert.False(clr(16 * 16))
             End Sub)
     End Sub
 
