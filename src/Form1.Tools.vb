@@ -367,8 +367,7 @@ Partial Public Class Form1
     Private Sub Button22_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button22.Click
         b = MsgBox("Информация о символе будет удалена. Продолжить?", _
         MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, "Внимание!")
-        ' 7 is the No answer (vbNo).
-        If b = 7 Then Exit Sub
+        If b = vbNo Then Exit Sub
         massimb_off(resimb, clik, oldcenter)
         text1(simb).ForeColor = Color.LightGray
         ' Label text is blanked only for codes below 32 and from 127 to 191. Other glyphs keep
@@ -395,7 +394,7 @@ Partial Public Class Form1
         End If
         b = MsgBox("Данные знакогенератора будут удалены. Продолжить?", _
         MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, "Внимание!")
-        If b = 7 Then Exit Sub
+        If b = vbNo Then Exit Sub
         ' Moves the highlight from the previously selected glyph to glyph 0.
         text1(oldsimb).BackColor = Color.White
         cleargen()

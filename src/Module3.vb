@@ -18,7 +18,7 @@ Module Module3
             tex = "Параметры  шрифта из данного файла " & vbCr
             tex1 = "распознать не удалось. Попробуйте" & vbCr
             tex = tex & tex1 & "задать их в ручном режиме."
-            MsgBox(tex, 0 + 64, "Информация")
+            MsgBox(tex, vbInformation, "Информация")
             Form1.Cursor = Cursors.Arrow
             FileClose(f)
             Exit Sub
@@ -63,15 +63,14 @@ Module Module3
             If ts <> 2 Then
                 tex2 = "Загрузить с этими параметрами?" & vbCr & vbCr
                 tex = tex & tex2
-                ' Style 3 is Yes/No/Cancel. No (7) aborts and closes the file, Yes (6) keeps
-                ' loadtype 7, and Cancel (2) gives loadtype 2.
-                xx = MsgBox(tex, 3 + 0, "Результат распознавания")
-                If xx = 7 Then
+                ' No aborts and closes the file, Yes keeps loadtype 7, and Cancel gives loadtype 2.
+                xx = MsgBox(tex, vbYesNoCancel, "Результат распознавания")
+                If xx = vbNo Then
                     recog = False
                     FileClose(f)
                     Form1.Cursor = Cursors.Arrow : Exit Sub
                 End If
-                If xx = 6 Then loadtype = 7 Else loadtype = 2
+                If xx = vbYes Then loadtype = 7 Else loadtype = 2
             Else              '          ts=2
                 tex2 = "Неполный кириллический знакогенератор." & vbCr
                 tex3 = "Допустимо наложение на текущий образ." & vbCr
@@ -89,12 +88,12 @@ Module Module3
                         tex = tex & tex2 & tex3
                         ' The button code is stored as loadtype directly: 6 for Yes, 7 for No, 2
                         ' for Cancel.
-                        loadtype = MsgBox(tex, 3 + 0, "Результат распознавания")
+                        loadtype = MsgBox(tex, vbYesNoCancel, "Результат распознавания")
                     Else
                         tex = tex & tex2 & tex4
-                        ' Style 4 has only Yes and No; No maps to loadtype 2.
-                        xx = MsgBox(tex, 4 + 0, "Результат распознавания")
-                        If xx = 6 Then loadtype = 7 Else loadtype = 2
+                        ' Only Yes and No are offered here; No maps to loadtype 2.
+                        xx = MsgBox(tex, vbYesNo, "Результат распознавания")
+                        If xx = vbYes Then loadtype = 7 Else loadtype = 2
                     End If
                 End If
             End If
