@@ -276,7 +276,7 @@ there_is_exit:
             ' Distance from the start point. Example: start (0,0) and cursor (3,4) give R=5. It is
             ' shown only in mode 8 after a first click.
             r = Math.Sqrt((xn - xcur) ^ 2 + (yn - ycur) ^ 2) 'находится расстояние между текущим и исходным
-            Label6.Visible = True : Label6.Text = "R=" + [Str](r)
+            Label6.Visible = True : Label6.Text = "R=" + Str(r)
         Else
 
             Label6.Visible = False

@@ -844,7 +844,6 @@ Module Module1
         ElseIf testfnt = 8 Then
             ncol = 48 : nstr = 56 : cb = 336 '48/7(14x48) 
         End If
-        simb1 = 0 'для загрузки из простого экрана при расчете с рабочего, передаем имя
         ' yy = newrazv * 2, plus 1 when pos is False. recognize decodes it back the same way.
         If newrazv = 0 Then
             If pos = True Then
@@ -1077,11 +1076,9 @@ Module Module1
                 Equal(simb1 + 1, yy, testfnt) = ver
             End If
         Next
-        ' x ends as simb1 + 3, the last entry of the group. x is module-level, so this overwrites
-        ' it for every caller.
-        x = simb1 + 1
-        x = x + 1
-        x = x + 1
+        ' x is simb1 + 3, the last entry of the group. x is module-level, so this overwrites it for
+        ' every caller.
+        x = simb1 + 3
         ver = 1
         For xx = simb1 To x
             ver = ver * Equal(xx, yy, testfnt)

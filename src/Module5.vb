@@ -33,7 +33,7 @@ Module Module5
             simb = simb + 1
         Loop Until simb > 255
 
-        GenNull = False : GenNull = False
+        GenNull = False
 
         If razv = 0 Then tex = "вертикальная 1  "
         If razv = 1 Then tex = "вертикальная 2  "
@@ -388,7 +388,6 @@ Labe_gorizontal:
     ''' </summary>
     Sub bytev1(ByRef tex, ByVal nb)
         tex = ""
-        m = fnt(nb)
         If razv > 1 Then m = fntin(nb) Else m = fnt(nb)
         If m And 1 Then tex = "1" + tex Else tex = "0" + tex
         If m And 2 Then tex = "1" + tex Else tex = "0" + tex

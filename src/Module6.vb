@@ -707,10 +707,10 @@ Module Module6
             If dx > 0 Then dx = 1
             If dx < 0 Then dx = -1
             For j = 1 To D Step 1
-                ' CInt rounds each offset to a whole cell, with halves going to the even number.
+                ' Each offset is rounded to a whole cell, with halves going to the even number.
                 l = CInt(dy * j) * ncol
-                k = CInt(dx * j)
-                i = CInt(indn + k + l)
+                k = dx * j
+                i = indn + k + l
                 clr(i) = True
                 If Form1.picture1(i).BackColor = Color.FromArgb(Col_yellow) Then Form1.picture1(i).BackColor = Color.FromArgb(Col_red)
                 If Form1.picture1(i).BackColor = Color.FromArgb(Col_red) Then Form1.picture1(i).BackColor = Color.FromArgb(Col_red)
@@ -779,8 +779,8 @@ Module Module6
             If dx < 0 Then dx = -1
             For j = 1 To D Step 1
                 l = CInt(dy * j) * ncol
-                k = CInt(dx * j)
-                i = CInt(indn + k + l)
+                k = dx * j
+                i = indn + k + l
                 clr(i) = True
 
                 If Form1.picture1(i).BackColor = Color.FromArgb(Col_yellow) Then Form1.picture1(i).BackColor = Color.FromArgb(Col_red)

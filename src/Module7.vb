@@ -12,8 +12,7 @@ Module Module7
 
         ' Column 5 holds the glyph as it was when the history was reset, and savehist never writes
         ' to that column.
-        hp = 6
-        hp = hp - 1
+        hp = 5
         hist(hp) = hp
         itemp = cb - 1
         For nb1 = 0 To itemp
