@@ -407,8 +407,8 @@ Module Module1
             ' A file named like "t3.mod" is itself a model: its size comes from the digit and no
             ' scoring happens. A non-digit gives Val 0, which means 6x8. Digit 9 matches no case,
             ' so ncol and nstr keep their previous values.
-            tex2 = Microsoft.VisualBasic.Right(fileload, 6) 'проверка на файл модели
-            If Microsoft.VisualBasic.Left(tex2, 1) = "t" And Microsoft.VisualBasic.Right(tex2, 3) = "mod" Then
+            tex2 = Right(fileload, 6) 'проверка на файл модели
+            If Left(tex2, 1) = "t" And Right(tex2, 3) = "mod" Then
                 frm = "Модель"
                 tipZG = "Модель"
                 x = Val(Mid(tex2, 2, 1))
@@ -1100,7 +1100,7 @@ Module Module1
         Else
             ' A missing model file is created empty under file number 1. fntres then stays all
             ' zero for this model.
-            tex1 = Microsoft.VisualBasic.Right(tex, 6)
+            tex1 = Right(tex, 6)
             tex2 = "Файл моделей  " & tex1 & "  не найден. С целью недопущения" & Chr(13)
             tex2 = tex2 & "критических ошибок и возможности продолжения работы" & Chr(13)
             tex2 = tex2 & "будет создан пустой файл с этим именем, однако некоторые" & Chr(13)
@@ -1120,55 +1120,55 @@ Module Module1
             If tex = "" Or tex = " " Then
                 'пустая строка
             Else
-                tex2 = Microsoft.VisualBasic.Left(tex, 2)
+                tex2 = Left(tex, 2)
                 'первые два символа коментария
                 If tex2 = "/*" Then
                     'Начало многострочного комментария
-                    tex2 = Microsoft.VisualBasic.Right(tex, 2)
+                    tex2 = Right(tex, 2)
                     If tex2 = "*/" Then
                         'конец коментария считан.
                     Else
                         Do
                             tex = LineInput(f)
                             'Чтение строк пока не найден конец комментария
-                            tex2 = Microsoft.VisualBasic.Right(tex, 2)
+                            tex2 = Right(tex, 2)
                         Loop Until tex2 = "*/"
                     End If
                 Else
-                    tex2 = Microsoft.VisualBasic.Left(tex, 1)
+                    tex2 = Left(tex, 1)
                     ' Lines starting with ', ; or / are comments.
                     If tex2 = "'" Or tex2 = ";" Or tex2 = "/" Then
                         'однострочный комментарий
                     Else
-                        x = Microsoft.VisualBasic.Len(tex)
+                        x = Len(tex)
                         ' A leading "Data" or ".db" directive is removed before the values are
                         ' split.
-                        If Microsoft.VisualBasic.Left(tex, 4) = "Data" Then
+                        If Left(tex, 4) = "Data" Then
                             'если директива Data 
-                            tex = Microsoft.VisualBasic.Trim(Microsoft.VisualBasic.Right(tex, x - 4))
+                            tex = Trim(Right(tex, x - 4))
                         End If
-                        If Microsoft.VisualBasic.Left(tex, 3) = ".db" Then
+                        If Left(tex, 3) = ".db" Then
                             'если директива .db 
-                            tex = Microsoft.VisualBasic.Trim(Microsoft.VisualBasic.Right(tex, x - 3))
+                            tex = Trim(Right(tex, x - 3))
                         End If
-                        x = Microsoft.VisualBasic.Len(tex)
+                        x = Len(tex)
                         'цикл вычленения побайтных выражений
                         x2 = 1
                         x3 = 1
                         Do
-                            tex3 = Microsoft.VisualBasic.Mid(tex, x3, 1)
+                            tex3 = Mid(tex, x3, 1)
                             ' The characters ', ; and / end the data part of the line; a value before
                             ' them is still read as the last one.
                             If tex3 = "'" Or tex3 = ";" Or tex3 = "/" Then
                                 'достигнуто окончание обрабатываемой строки
-                                If Microsoft.VisualBasic.Trim(Microsoft.VisualBasic.Mid(tex, x2, x3 - x2)) = "" Then Exit Do
+                                If Trim(Mid(tex, x2, x3 - x2)) = "" Then Exit Do
                                 x = x3 - 1
                             End If
                             ' Elements are split at commas. When the scan passes the end of the
                             ' line, the remaining text becomes the last element.
                             If tex3 = "," Or x3 > x Then
-                                tex2 = Microsoft.VisualBasic.Mid(tex, x2, x3 - x2)
-                                tex2 = Microsoft.VisualBasic.Trim(tex2)
+                                tex2 = Mid(tex, x2, x3 - x2)
+                                tex2 = Trim(tex2)
                             Else
                                 x3 += 1
                                 Continue Do
@@ -1180,31 +1180,31 @@ Module Module1
                             '2а. 0x в начале и три знака - ошибка - лишний 0
                             '3. h на конце 1-4 знака - шестнадцатеричное с окончанием
                             'определяем длину выражения и если в начале один из признаков приводим к формату
-                            x1 = Microsoft.VisualBasic.Len(tex2)
+                            x1 = Len(tex2)
                             ' Accepted forms, all rewritten as "&H" text for Val: "$A5", "#A5",
                             ' "&HA5", "0xA5", "A5h", and the four-character "0A5h", of which only
                             ' the middle two characters are kept.
-                            If (Microsoft.VisualBasic.Left(tex2, 1) = "$" Or Microsoft.VisualBasic.Left(tex2, 1) = "#") AndAlso x1 = 3 Then
-                                tex3 = Microsoft.VisualBasic.Right(tex2, x1 - 1)
+                            If (Left(tex2, 1) = "$" Or Left(tex2, 1) = "#") AndAlso x1 = 3 Then
+                                tex3 = Right(tex2, x1 - 1)
                                 tex2 = "&H" & tex3
                                 GoTo M17
-                            ElseIf Not (Microsoft.VisualBasic.Left(tex2, 2) = "&h" Or _
-                                   Microsoft.VisualBasic.Left(tex2, 2) = "&H") OrElse _
+                            ElseIf Not (Left(tex2, 2) = "&h" Or _
+                                   Left(tex2, 2) = "&H") OrElse _
                                    x1 <> 4 Then
-                                If Microsoft.VisualBasic.Left(tex2, 2) = "0x" And x1 = 4 Then
-                                    tex3 = Microsoft.VisualBasic.Right(tex2, x1 - 2)
+                                If Left(tex2, 2) = "0x" And x1 = 4 Then
+                                    tex3 = Right(tex2, x1 - 2)
                                     tex2 = "&H" & tex3
                                     GoTo M17
                                 Else
-                                    If Microsoft.VisualBasic.Right(tex2, 1) = "h" Or _
-                                       Microsoft.VisualBasic.Right(tex2, 1) = "H" Then
+                                    If Right(tex2, 1) = "h" Or _
+                                       Right(tex2, 1) = "H" Then
                                         'оставляем два или три знака
                                         If x1 = 3 Then
-                                            tex3 = Microsoft.VisualBasic.Left(tex2, 2)
+                                            tex3 = Left(tex2, 2)
                                             tex2 = "&H" & tex3
                                             GoTo M17
                                         ElseIf x1 = 4 Then
-                                            tex3 = Microsoft.VisualBasic.Mid(tex2, 2, 2)
+                                            tex3 = Mid(tex2, 2, 2)
                                             tex2 = "&H" & tex3
                                             GoTo M17
                                         End If
@@ -1223,7 +1223,7 @@ M17:
                             ' A rewritten element that is not numeric is dropped without a message
                             ' and does not take a slot.
                             If IsNumeric(tex2) Then 'tex2 - байтовая единица в любом представлении
-                                fntres(i) = Microsoft.VisualBasic.Val(tex2)
+                                fntres(i) = Val(tex2)
                                 i += 1
                             End If
                             If i > (84 * 1024) Then
